@@ -206,7 +206,7 @@ Public Class Form1
             fl = OpenFileDialog1.FileName
             gn = System.IO.Path.ChangeExtension(fl, ".ncd")
             Dim sw As New StreamWriter(gn) : Dim i As Integer = 0
-            sw.WriteLine(idxno(i) & "(  start-----")
+            sw.WriteLine(idxno(i) & "(  start-----)")
 
             FileOpen(1, fl, OpenMode.Input)
             Dim t As String

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
 Public Class frmMain
-    Inherits System.Windows.Forms.Form
+    Inherits Form1
 #Region " Windows Form Designer generated code "
 #End Region
 
