@@ -29,14 +29,13 @@ Public Class JobTests
         Dim d = Folder("a.ncc", "Layer_1|G00X0.00000Y0.00000|G01X10.00000Y0.00000")
         Dim f = Open()
         Assert.Empty(Click(f.btnNCC2NCD, Path.Combine(d, "a.ncc")))
-        Dim text = File.ReadAllText(Path.Combine(d, "a.ncd"))
-        Assert.Equal(text, f.TextBox1.Text)
+        Assert.Equal(File.ReadAllText(Path.Combine(d, "a.ncd")), f.TextBox1.Text)
         f.Close()
         Assert.Equal({"N0001 (  start-----)", "N0002 G00 Z3.000 F200.000", "N0003 G00 X0.000 Y0.000 F150.000",
                       "N0004 M03S3000", "N0005 (  pass No. 1)", "N0006 (Layer_1)", "N0007 G00 Z3.000 F200.000",
                       "N0008 G00 X0.00000 Y0.00000 F150.000", "N0009 G01 Z0.000 F200.000", "N0010 G01 Z-1.000 F60.000",
                       "N0011 G01 X10.00000 Y0.00000 F140.000", "N0012 G00 Z3.000 F200.000", "N0013 M05",
-                      "N0014 G00 X0.000 Y0.000 F150.000"}, text.TrimEnd().Split({vbCrLf, vbLf}, StringSplitOptions.None))
+                      "N0014 G00 X0.000 Y0.000 F150.000"}, File.ReadAllLines(Path.Combine(d, "a.ncd")))
     End Sub
 
     <Theory>
