@@ -268,8 +268,8 @@ Module DXFout
 		If sw = True Then
 			Do While EOF(1) = False
 				a1 = LineInput(1)
+				a2 = LineInput(1)
 				If Trim(a1) = "0" Then
-					a2 = LineInput(1)
 					a2 = Trim(a2)
 					Select Case a2
 						Case "LINE"
@@ -300,6 +300,8 @@ Module DXFout
 							Loop 
 						Case "ARC"
 							nArc = nArc + 1
+							' Every entity takes the next row, so nLine counts the rows of all three kinds.
+							nLine = nLine + 1
 							ReDim Preserve buf(nLine)
 							ReDim Preserve dat(5, nLine)
 							Do While EOF(1) = False
@@ -325,8 +327,9 @@ Module DXFout
 							Loop 
 						Case "CIRCLE"
 							nCircle = nCircle + 1
+							nLine = nLine + 1
 							ReDim Preserve buf(nLine)
-							ReDim Preserve dat(3, nLine)
+							ReDim Preserve dat(5, nLine)
 							Do While EOF(1) = False
 								a1 = LineInput(1)
 								a2 = LineInput(1)
@@ -348,6 +351,7 @@ Module DXFout
 				End If
 			Loop 
 		End If
+		Dxf_ReadLineArcCircle = nLine
 		FileClose()
 	End Function
 	'③Dxf_ReadLine
@@ -373,8 +377,8 @@ Module DXFout
 		If sw = True Then
 			Do While EOF(1) = False
 				a1 = LineInput(1)
+				a2 = LineInput(1)
 				If Trim(a1) = "0" Then
-					a2 = LineInput(1)
 					a2 = Trim(a2)
 					Select Case a2
 						Case "LINE"
@@ -439,8 +443,8 @@ Module DXFout
 		If sw = True Then
 			Do While EOF(1) = False
 				a1 = LineInput(1)
+				a2 = LineInput(1)
 				If Trim(a1) = "0" Then
-					a2 = LineInput(1)
 					a2 = Trim(a2)
 					Select Case a2
 						Case "ARC"
@@ -496,8 +500,8 @@ Module DXFout
 		If sw = True Then
 			Do While EOF(1) = False
 				a1 = LineInput(1)
+				a2 = LineInput(1)
 				If Trim(a1) = "0" Then
-					a2 = LineInput(1)
 					a2 = Trim(a2)
 					Select Case a2
 						Case "CIRCLE"
@@ -558,12 +562,12 @@ Module DXFout
 				' "0"/"VERTEX" pair is supplied here instead of read.
 				If pline = 0 Then
 					a1 = LineInput(1)
+					a2 = LineInput(1)
 				Else
 					a1 = "0"
 				End If
 				If Trim(a1) = "0" Then
 					If pline = 0 Then
-						a2 = LineInput(1)
 						a2 = Trim(a2)
 					Else
 						a2 = "VERTEX"
@@ -577,6 +581,7 @@ Module DXFout
 								Do While EOF(1) = False
 									a1 = LineInput(1)
 									a2 = LineInput(1)
+									If Trim(a1) = "0" Then a1 = a2 'VERTEX, SEQEND
 									Select Case Trim(a1)
 										Case "6"
 										Case "8" '--8 レイヤー
@@ -612,6 +617,7 @@ Module DXFout
 							Do While EOF(1) = False
 								a1 = LineInput(1)
 								a2 = LineInput(1)
+								If Trim(a1) = "0" Then a1 = a2 'VERTEX, SEQEND
 								Select Case Trim(a1)
 									Case "8"
 									Case "10"
@@ -655,8 +661,8 @@ Module DXFout
 		If sw = True Then
 			Do While EOF(1) = False
 				a1 = LineInput(1)
+				a2 = LineInput(1)
 				If Trim(a1) = "0" Then
-					a2 = LineInput(1)
 					a2 = Trim(a2)
 					Select Case a2
 						Case "POLYLINE"
@@ -664,6 +670,7 @@ Module DXFout
 							Do While EOF(1) = False
 								a1 = LineInput(1)
 								a2 = LineInput(1)
+								If Trim(a1) = "0" Then a1 = a2 'VERTEX, SEQEND
 								Select Case Trim(a1)
 									Case "70"
 										f = True '閉じる
@@ -680,6 +687,7 @@ Module DXFout
 								Do While EOF(1) = False
 									a1 = LineInput(1)
 									a2 = LineInput(1)
+									If Trim(a1) = "0" Then a1 = a2 'VERTEX, SEQEND
 									Select Case Trim(a1)
 										Case "6"
 										Case "8" '--8 レイヤー
@@ -968,9 +976,9 @@ Module DXFout
 
 	Public Sub DxfHeaderBlocks()
 		PrintLine(3, "  0")
-		PrintLine(3, "BLOCKS")
+		PrintLine(3, "SECTION")
 		PrintLine(3, "  2")
-		PrintLine(3, "ENTITIES")
+		PrintLine(3, "BLOCKS")
 	End Sub
 
 	Public Sub DxfHeaderEntities()

@@ -38,7 +38,7 @@ Public Class Form1
         cmdLineHead = "G00 X0.000 Y0.000" & f1
         ' These checks run before the StreamWriter is created, so a rejected setting leaves any
         ' existing .ncd untouched.
-        If txtZav.Text < 0 Then
+        If Not IsNumeric(txtZav.Text) OrElse txtZav.Text < 0 Then
             MsgBox("浮上高さが不足です")
             Exit Sub
         End If
@@ -67,110 +67,115 @@ Public Class Form1
         ncd_name = System.IO.Path.ChangeExtension(flname, ".ncd")
         ' StreamWriter overwrites an existing .ncd of the same name.
         Dim sw As New StreamWriter(ncd_name)   'ファイル書込み用ストリーム
-        Dim i As Integer = 0
-        Dim cstep As Short          '現在のステップ数
-        Dim z, barz As Double       '今回深さと前回深さ
+        Try
+            Dim i As Integer = 0
+            Dim cstep As Short          '現在のステップ数
+            Dim z, barz As Double       '今回深さと前回深さ
 
-        sw.WriteLine(idxno(i) & "(  start-----)")
-        sw.WriteLine(idxno(i) & cmdHeader)
-        sw.WriteLine(idxno(i) & cmdLineHead)
-        sw.WriteLine(idxno(i) & cmdStart)
-        Dim delt As Double = 0.0001    '丸め誤差に対するマージン
-        Dim pointLoad As Boolean       'Zstart
-        Dim barx, bary As Double
-        For k = 1 To maxstep
-            ' Resetting to 0 means lines before any Layer_ header are skipped on every pass.
-            cstep = 0   'Layer No
-            ' This forces the lift and descent at the first rapid of each pass, even when the tool
-            ' already sits at that XY from the previous pass, because the new pass needs the new
-            ' depth.
-            pointLoad = True
-            sw.WriteLine(idxno(i) & "(  pass No." & Str(k) & ")")
-            ' Each pass descends at Zmove feed to z, where the previous pass ended, then plunges
-            ' at Zmill feed to barz. With start 0, unit 1, half and end 3, pass 1 goes 0 to -0.5,
-            ' pass 2 goes -0.5 to -1.5, pass 3 goes -1.5 to -2.5, and pass 4 goes -2.5 to -3.5,
-            ' clamped to -3.
-            If k = 1 Then
-                '１段目では終点deep（txtZfm.Text)まで加工
-                z = Val(txtZfm.Text)
-                barz = -Zstep * delta2
-                ' barz never goes below -Zto, so the last pass may be shallower than one unit.
-                If barz < -Val(txtZto.Text) Then barz = -Val(txtZto.Text) '最終段はZtoで制限
-            Else
-                '２段目からは行き過ぎ＝Zstep*unit
-                z = Val(txtZfm.Text) - Zstep * delta2 - (k - 2) * delta2
-                barz = z - delta2
-                If barz < -Val(txtZto.Text) Then barz = -Val(txtZto.Text) '最終段はZtoで制限
-            End If
-
-            Fz1 = "G01 Z" & fmt(z) & " F" & fmt(Val(txtZmove.Text))
-            Fz2 = "G01 Z" & fmt(barz) & " F" & fmt(Val(txtZmill.Text))
-
-            '------------------
-            FileOpen(1, flname, OpenMode.Input)
-            Dim t As String = ""
-            While Not EOF(1)
-                While Not EOF(1)
-                    t = LineInput(1)
-                    ' An empty line makes Substring(0, 1) throw.
-                    If t.Substring(0, 1) = "G" Then Exit While
-                    ' Non-G lines are Layer_ headers, and Substring(6) skips "Layer_". Layer n is
-                    ' milled on passes 1 to n. Val gives 0 for a non-numeric name, so such a layer
-                    ' is never milled.
-                    cstep = Val(t.Substring(6))   'LayerNo
-                    If cstep >= k Then sw.WriteLine(idxno(i) & "(" & t & ")")
-                End While
-                ' cstep keeps the layer of the last header, so it applies to every G line after it
-                ' until the next header.
-                If cstep >= k Then  'Goutを含めた上で、該当Layer以下ならば除外
-                    ' NCC coordinates have no spaces, and adding them lets Val stop at the end of
-                    ' each number. InStr is 1-based, so Substring(InStr) starts just after the
-                    ' letter: "G01 X12.5 Y3" gives X=12.5. A missing letter gives InStr 0, the
-                    ' whole line, and Val 0.
-                    t = t.Replace("X", " X")
-                    t = t.Replace("Y", " Y")
-                    t = t.Replace("I", " I")
-                    t = t.Replace("J", " J")
-                    Select Case t.Substring(0, 3)
-                        Case "G00"
-                            Dim x As Double = Val(t.Substring(InStr(t, "X")))
-                            Dim y As Double = Val(t.Substring(InStr(t, "Y")))
-                            ' A rapid is written only when its target is more than 0.01 from the
-                            ' last end point on X or Y (squared difference over delt), or on the
-                            ' first G00 of a pass. Otherwise the G00 line is dropped and cutting
-                            ' goes on at the current depth, so touching shapes are milled without
-                            ' lifting.
-                            If (x - barx) ^ 2 > delt Or (y - bary) ^ 2 > delt Or pointLoad Then
-                                ' The order is lift to Zav, travel, descend to the previous depth,
-                                ' then plunge deeper. Plunging before the travel would drag the
-                                ' tool through the work.
-                                sw.WriteLine(idxno(i) & cmdHeader)  '持ち上げて
-                                sw.WriteLine(idxno(i) & t & f1)     'G00
-                                sw.WriteLine(idxno(i) & Fz1)        'New depth
-                                sw.WriteLine(idxno(i) & Fz2)        'start bit deeper
-                                pointLoad = False
-                            End If
-                            barx = Val(t.Substring(InStr(t, "X")))
-                            bary = Val(t.Substring(InStr(t, "Y")))
-                        Case "G01"
-                            sw.WriteLine(idxno(i) & t & f2)
-                            barx = Val(t.Substring(InStr(t, "X")))
-                            bary = Val(t.Substring(InStr(t, "Y")))
-                        Case "G02", "G03"
-                            sw.WriteLine(idxno(i) & t & f3)
-                            barx = Val(t.Substring(InStr(t, "X")))
-                            bary = Val(t.Substring(InStr(t, "Y")))
-                    End Select
+            sw.WriteLine(idxno(i) & "(  start-----)")
+            sw.WriteLine(idxno(i) & cmdHeader)
+            sw.WriteLine(idxno(i) & cmdLineHead)
+            sw.WriteLine(idxno(i) & cmdStart)
+            Dim delt As Double = 0.0001    '丸め誤差に対するマージン
+            Dim pointLoad As Boolean       'Zstart
+            Dim barx, bary As Double
+            For k = 1 To maxstep
+                ' Resetting to 0 means lines before any Layer_ header are skipped on every pass.
+                cstep = 0   'Layer No
+                ' This forces the lift and descent at the first rapid of each pass, even when the tool
+                ' already sits at that XY from the previous pass, because the new pass needs the new
+                ' depth.
+                pointLoad = True
+                sw.WriteLine(idxno(i) & "(  pass No." & Str(k) & ")")
+                ' Each pass descends at Zmove feed to z, where the previous pass ended, then plunges
+                ' at Zmill feed to barz. With start 0, unit 1, half and end 3, pass 1 goes 0 to -0.5,
+                ' pass 2 goes -0.5 to -1.5, pass 3 goes -1.5 to -2.5, and pass 4 goes -2.5 to -3.5,
+                ' clamped to -3.
+                If k = 1 Then
+                    '１段目では終点deep（txtZfm.Text)まで加工
+                    z = Val(txtZfm.Text)
+                    barz = Val(txtZfm.Text) - Zstep * delta2
+                    ' barz never goes below -Zto, so the last pass may be shallower than one unit.
+                    If barz < -Val(txtZto.Text) Then barz = -Val(txtZto.Text) '最終段はZtoで制限
+                Else
+                    '２段目からは行き過ぎ＝Zstep*unit
+                    z = Val(txtZfm.Text) - Zstep * delta2 - (k - 2) * delta2
+                    barz = z - delta2
+                    If barz < -Val(txtZto.Text) Then barz = -Val(txtZto.Text) '最終段はZtoで制限
                 End If
-            End While
-            FileClose(1)
-        Next k
 
-        sw.WriteLine(idxno(i) & cmdHeader) '持ち上げて
-        sw.WriteLine(idxno(i) & cmdStop)
-        sw.WriteLine(idxno(i) & cmdLineHead)
-        ' The writer must be closed before reading back, so buffered output reaches the file.
-        sw.Close()
+                Fz1 = "G01 Z" & fmt(z) & " F" & fmt(Val(txtZmove.Text))
+                Fz2 = "G01 Z" & fmt(barz) & " F" & fmt(Val(txtZmill.Text))
+
+                '------------------
+                FileOpen(1, flname, OpenMode.Input)
+                Dim t As String = ""
+                While Not EOF(1)
+                    While Not EOF(1)
+                        t = LineInput(1)
+                        ' An empty line makes Substring(0, 1) throw.
+                        If t.Substring(0, 1) = "G" Then Exit While
+                        ' Non-G lines are Layer_ headers, and Substring(6) skips "Layer_". Layer n is
+                        ' milled on passes 1 to n. Val gives 0 for a non-numeric name, so such a layer
+                        ' is never milled.
+                        cstep = Val(t.Substring(6))   'LayerNo
+                        If cstep >= k Then sw.WriteLine(idxno(i) & "(" & t & ")")
+                    End While
+                    ' cstep keeps the layer of the last header, so it applies to every G line after it
+                    ' until the next header.
+                    If cstep >= k Then  'Goutを含めた上で、該当Layer以下ならば除外
+                        ' NCC coordinates have no spaces, and adding them lets Val stop at the end of
+                        ' each number. InStr is 1-based, so Substring(InStr) starts just after the
+                        ' letter: "G01 X12.5 Y3" gives X=12.5. A missing letter gives InStr 0, the
+                        ' whole line, and Val 0.
+                        t = t.Replace("X", " X")
+                        t = t.Replace("Y", " Y")
+                        t = t.Replace("I", " I")
+                        t = t.Replace("J", " J")
+                        Select Case t.Substring(0, 3)
+                            Case "G00"
+                                Dim x As Double = Val(t.Substring(InStr(t, "X")))
+                                Dim y As Double = Val(t.Substring(InStr(t, "Y")))
+                                ' A rapid is written only when its target is more than 0.01 from the
+                                ' last end point on X or Y (squared difference over delt), or on the
+                                ' first G00 of a pass. Otherwise the G00 line is dropped and cutting
+                                ' goes on at the current depth, so touching shapes are milled without
+                                ' lifting.
+                                If (x - barx) ^ 2 > delt Or (y - bary) ^ 2 > delt Or pointLoad Then
+                                    ' The order is lift to Zav, travel, descend to the previous depth,
+                                    ' then plunge deeper. Plunging before the travel would drag the
+                                    ' tool through the work.
+                                    sw.WriteLine(idxno(i) & cmdHeader)  '持ち上げて
+                                    sw.WriteLine(idxno(i) & t & f1)     'G00
+                                    sw.WriteLine(idxno(i) & Fz1)        'New depth
+                                    sw.WriteLine(idxno(i) & Fz2)        'start bit deeper
+                                    pointLoad = False
+                                End If
+                                barx = Val(t.Substring(InStr(t, "X")))
+                                bary = Val(t.Substring(InStr(t, "Y")))
+                            Case "G01"
+                                sw.WriteLine(idxno(i) & t & f2)
+                                barx = Val(t.Substring(InStr(t, "X")))
+                                bary = Val(t.Substring(InStr(t, "Y")))
+                            Case "G02", "G03"
+                                sw.WriteLine(idxno(i) & t & f3)
+                                barx = Val(t.Substring(InStr(t, "X")))
+                                bary = Val(t.Substring(InStr(t, "Y")))
+                        End Select
+                    End If
+                End While
+                FileClose(1)
+            Next k
+
+            sw.WriteLine(idxno(i) & cmdHeader) '持ち上げて
+            sw.WriteLine(idxno(i) & cmdStop)
+            sw.WriteLine(idxno(i) & cmdLineHead)
+        Finally
+            ' The writer must be closed before reading back, so buffered output reaches the file.
+            ' Channel 1 is closed here too, so a pass that fails leaves it free for the next run.
+            FileClose(1)
+            sw.Close()
+        End Try
 
         TextBox1.Text = My.Computer.FileSystem.ReadAllText(ncd_name)
     End Sub
@@ -209,31 +214,34 @@ Public Class Form1
             sw.WriteLine(idxno(i) & "(  start-----)")
 
             FileOpen(1, fl, OpenMode.Input)
-            Dim t As String
-            ' Lines before any G code are taken as G00.
-            Dim barG As String = "G00"
-            While Not EOF(1)
-                t = LineInput(1)
-                ' A line without a leading G or M repeats the last G code, which stays in effect.
-                ' After "G01X0Y0", "X10Y5" is written as "G01 X10 Y5". An empty line makes
-                ' Substring throw.
-                Select Case t.Substring(0, 1)
-                    Case "G"
-                        barG = t.Substring(0, 3)
-                    Case "M"
-                    Case Else
-                        t = barG & t
-                End Select
-                t = t.Replace("F", " F")
-                t = t.Replace("X", " X")
-                t = t.Replace("Y", " Y")
-                t = t.Replace("Z", " Z")
-                t = t.Replace("I", " I")
-                t = t.Replace("J", " J")
-                sw.WriteLine(idxno(i) & t)
-            End While
-            FileClose(1)
-            sw.Close()
+            Try
+                Dim t As String
+                ' Lines before any G code are taken as G00.
+                Dim barG As String = "G00"
+                While Not EOF(1)
+                    t = LineInput(1)
+                    ' A line without a leading G or M repeats the last G code, which stays in effect.
+                    ' After "G01X0Y0", "X10Y5" is written as "G01 X10 Y5". An empty line makes
+                    ' Substring throw.
+                    Select Case t.Substring(0, 1)
+                        Case "G"
+                            barG = t.Substring(0, 3)
+                        Case "M"
+                        Case Else
+                            t = barG & t
+                    End Select
+                    t = t.Replace("F", " F")
+                    t = t.Replace("X", " X")
+                    t = t.Replace("Y", " Y")
+                    t = t.Replace("Z", " Z")
+                    t = t.Replace("I", " I")
+                    t = t.Replace("J", " J")
+                    sw.WriteLine(idxno(i) & t)
+                End While
+            Finally
+                FileClose(1)
+                sw.Close()
+            End Try
             TextBox1.Text = My.Computer.FileSystem.ReadAllText(gn)
         End If
 
@@ -396,15 +404,15 @@ Public Class Form1
                                 sw.WriteLine("G02" & "X" & Format(arcX + arcRadius, "####0.00000") & "Y" & Format(arcY, "####0.00000") & "I" & Format(-arcRadius, "####0.00000") & "J0.0000")
 
                             Case "POLYLINE"  'POLYLINE 
-                                ' Any group 70 in the header sets arcflg, which later adds a
-                                ' segment back to the first vertex.
+                                ' Bit 1 of group 70 in the header sets arcflg, which later adds
+                                ' a segment back to the first vertex.
                                 arcflg = False
                                 While Not EOF(1)
                                     lnn = LineInput(1)
                                     val1 = LineInput(1)
                                     Select Case Trim(lnn)
                                         Case "70"
-                                            arcflg = True
+                                            arcflg = (Val(val1) And 1) = 1
                                         Case "0"
                                             If Trim(val1) = "VERTEX" Then Exit While
                                     End Select

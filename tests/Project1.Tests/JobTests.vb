@@ -40,6 +40,7 @@ Public Class JobTests
 
     <Theory>
     <InlineData("-1", "0", "1", "浮上高さが不足です")>
+    <InlineData("", "0", "1", "浮上高さが不足です")>
     <InlineData("3", "4", "5", "加工開始深さが不適です")>
     <InlineData("3", "2", "1", "加工終了深さが不適です")>
     Sub NccToNcdStopsOnABadDepthAndWritesNothing(zav As String, zfm As String, zto As String, message As String)

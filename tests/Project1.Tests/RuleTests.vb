@@ -13,10 +13,12 @@ Public Class RuleTests
     End Function
 
     <Theory>
-    <InlineData(False, "Z0.000 Z-1.000 Z-1.000 Z-2.000 Z-2.000 Z-2.800")>
-    <InlineData(True, "Z0.000 Z-0.500 Z-0.500 Z-1.500 Z-1.500 Z-2.500 Z-2.500 Z-2.800")>
-    Sub EachPassDescendsToTheLastDepthAndCutsOneUnitDeeperUpToTheEnd(half As Boolean, depths As String)
+    <InlineData(False, "0", "Z0.000 Z-1.000 Z-1.000 Z-2.000 Z-2.000 Z-2.800")>
+    <InlineData(True, "0", "Z0.000 Z-0.500 Z-0.500 Z-1.500 Z-1.500 Z-2.500 Z-2.500 Z-2.800")>
+    <InlineData(False, "0.5", "Z0.500 Z-0.500 Z-0.500 Z-1.500 Z-1.500 Z-2.500")>
+    Sub EachPassDescendsToTheLastDepthAndCutsOneUnitDeeperUpToTheEnd(half As Boolean, start As String, depths As String)
         Dim f = Open(half)
+        f.txtZfm.Text = start
         f.txtZto.Text = "2.8"
         Dim lines = Ncd(f, "Layer_9|G00X0Y0|G01X1Y0")
         Assert.Equal(depths.Split(" "c).Length \ 2, lines.Count(Function(l) l.StartsWith("(  pass No.")))
@@ -53,14 +55,41 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Sub AClosedPolylineEndsWithASegmentBackToItsStartShapedByTheLastBulge()
+    Sub OnlyAClosedPolylineEndsWithASegmentBackToItsStartShapedByTheLastBulge()
         Dim d = Folder("a.dxf", "  0|SECTION|  2|ENTITIES|  0|POLYLINE|  8|1| 66|1| 70|1|" &
             "  0|VERTEX|  8|1| 10|0.0| 20|0.0|  0|VERTEX|  8|1| 10|10.0| 20|0.0|  0|VERTEX|  8|1| 10|10.0| 20|10.0| 42|1.0|" &
+            "  0|SEQEND|  8|1|  0|POLYLINE|  8|1| 66|1| 70|0|  0|VERTEX|  8|1| 10|20.0| 20|0.0|  0|VERTEX|  8|1| 10|30.0| 20|0.0|" &
             "  0|SEQEND|  8|1|  0|ENDSEC|  0|EOF")
         Dim f = Open()
         Click(f.btnDXF2NCC, Path.Combine(d, "a.dxf"))
         f.Close()
         Assert.Equal({"Layer_1", "G00X0.00000Y0.00000", "G01X10.00000Y0.00000", "G01X10.00000Y10.00000",
-                      "G03X0.00000Y0.00000I-5.000000J-5.000000"}, File.ReadAllLines(Path.Combine(d, "a.ncc")))
+                      "G03X0.00000Y0.00000I-5.000000J-5.000000", "G00X20.00000Y0.00000", "G01X30.00000Y0.00000"},
+                     File.ReadAllLines(Path.Combine(d, "a.ncc")))
+    End Sub
+
+    Private Delegate Function Reader(flname As String, ByRef buf() As String, ByRef dat(,) As Double) As Long
+
+    ''' <summary>Runs a DXFout reader on the file and returns its rows as "layer:values".</summary>
+    Private Shared Function Rows(r As Reader, file As String) As String()
+        Dim buf() As String = Nothing, dat(,) As Double = Nothing
+        Dim n = r(file, buf, dat)
+        Return Enumerable.Range(1, CInt(n)).Select(Function(k) buf(k) & ":" & String.Join(" ", Enumerable.Range(0, dat.GetLength(0)).Select(Function(c) dat(c, k)))).ToArray()
+    End Function
+
+    <Fact>
+    Sub TheDxfReadersTakeEachEntityAndVertexInTurnWhateverValueEndsTheOneBefore()
+        Dim file = Path.Combine(Folder("a.dxf", "  0|SECTION|  2|ENTITIES|  0|POINT|  8|0| 10|1| 20|1| 30|0|" &
+            "  0|LINE|  8|0| 10|0| 20|0| 30|0| 11|10| 21|0| 31|0|  0|ARC|  8|0| 10|10| 20|10| 30|0| 40|5| 50|270| 51|0|" &
+            "  0|CIRCLE|  8|0| 10|20| 20|20| 30|0| 40|3|  0|POLYLINE|  8|0| 66|1| 70|1|" &
+            "  0|VERTEX|  8|0| 10|1| 20|2| 30|0|  0|VERTEX|  8|0| 10|3| 20|4| 30|0| 42|1|  0|SEQEND|  8|0|" &
+            "  0|POLYLINE|  8|0| 66|1|  0|VERTEX|  8|0| 10|5| 20|6| 30|0|  0|SEQEND|  8|0|  0|ENDSEC|  0|EOF"), "a.dxf")
+        Assert.Equal({"0:0 0 0 10 0 0"}, Rows(AddressOf Project1.DXFout.Dxf_ReadLine, file))
+        Assert.Equal({"0:10 10 0 5 270 0"}, Rows(AddressOf Project1.DXFout.Dxf_ReadArc, file))
+        Assert.Equal({"0:20 20 0 3"}, Rows(AddressOf Project1.DXFout.Dxf_ReadCircle, file))
+        Assert.Equal({"0:0 0 0 10 0 0", "0:10 10 0 5 270 0", "0:20 20 0 3 0 0"}, Rows(AddressOf Project1.DXFout.Dxf_ReadLineArcCircle, file))
+        Dim vertices = {"0:1 2 0 0 0 0", "0:3 4 0 1 0 0", "0:5 6 0 0 0 0"}
+        Assert.Equal(vertices, Rows(AddressOf Project1.DXFout.Dxf_ReadPolyLine, file))
+        Assert.Equal(vertices, Rows(AddressOf Project1.DXFout.Dxf_ReadPolyLine2, file))
     End Sub
 End Class
