@@ -94,7 +94,7 @@ Public Class Form1
                 If k = 1 Then
                     '１段目では終点deep（txtZfm.Text)まで加工
                     z = Val(txtZfm.Text)
-                    barz = Val(txtZfm.Text) - Zstep * delta2
+                    barz = z - Zstep * delta2
                     ' barz never goes below -Zto, so the last pass may be shallower than one unit.
                     If barz < -Val(txtZto.Text) Then barz = -Val(txtZto.Text) '最終段はZtoで制限
                 Else
