@@ -262,9 +262,9 @@ Public Class Form1
         Dim keyword, val1 As String
         Dim fl, fg As String   'layer名、入力DxfFileName
         Dim idx As Long
-        Dim arcL, arcAngl, arcAngl2, arcRadius As Double
+        Dim arcAngl, arcAngl2, arcRadius As Double
         Dim arcX, arcY, arcZ As Double
-        Dim endY, endZ As Double
+        Dim endX, endY, endZ As Double
         Dim bulge As Double
         Dim barX, barY, barDeg As Double
         Dim StartX, StartY As Double
@@ -272,7 +272,7 @@ Public Class Form1
         Dim layercnt As Short
         Dim layers(10) As String
 
-        Dim arcflg As Boolean
+        Dim closeflg As Boolean
 
         With OpenFileDialog1
             .Title = "ファイルの選択"
@@ -325,7 +325,7 @@ Public Class Form1
                                         Case "30"
                                             arcZ = Val(val1)
                                         Case "11"
-                                            arcL = Val(val1)
+                                            endX = Val(val1)
                                         Case "21"
                                             endY = Val(val1)
                                         Case "31"
@@ -340,7 +340,7 @@ Public Class Form1
                                     sw.WriteLine("Layer_" & fl)
                                 End If
                                 sw.WriteLine("G00" & "X" & Format(arcX, "####0.00000") & "Y" & Format(arcY, "####0.00000"))
-                                sw.WriteLine("G01" & "X" & Format(arcL, "####0.00000") & "Y" & Format(endY, "####0.00000"))
+                                sw.WriteLine("G01" & "X" & Format(endX, "####0.00000") & "Y" & Format(endY, "####0.00000"))
 
                             Case "ARC"    'ARC 
                                 While Not EOF(1)
@@ -404,15 +404,15 @@ Public Class Form1
                                 sw.WriteLine("G02" & "X" & Format(arcX + arcRadius, "####0.00000") & "Y" & Format(arcY, "####0.00000") & "I" & Format(-arcRadius, "####0.00000") & "J0.0000")
 
                             Case "POLYLINE"  'POLYLINE 
-                                ' Bit 1 of group 70 in the header sets arcflg, which later adds
+                                ' Bit 1 of group 70 in the header sets closeflg, which later adds
                                 ' a segment back to the first vertex.
-                                arcflg = False
+                                closeflg = False
                                 While Not EOF(1)
                                     lnn = LineInput(1)
                                     val1 = LineInput(1)
                                     Select Case Trim(lnn)
                                         Case "70"
-                                            arcflg = (Val(val1) And 1) = 1
+                                            closeflg = (Val(val1) And 1) = 1
                                         Case "0"
                                             If Trim(val1) = "VERTEX" Then Exit While
                                     End Select
@@ -477,7 +477,7 @@ Public Class Form1
                                     barDeg = bulge
                                     If seqend = True Then Exit While
                                 End While
-                                If arcflg = True Then
+                                If closeflg = True Then
                                     ' bulge still holds the last vertex's value, which shapes the
                                     ' closing segment back to the start.
                                     If bulge = 0 Then
