@@ -207,13 +207,13 @@ Public Class Form1
         Dim dlgrslt As System.Windows.Forms.DialogResult
         dlgrslt = OpenFileDialog1.ShowDialog()
         If dlgrslt = Windows.Forms.DialogResult.OK Then
-            Dim fl, gn As String
-            fl = OpenFileDialog1.FileName
-            gn = System.IO.Path.ChangeExtension(fl, ".ncd")
-            Dim sw As New StreamWriter(gn) : Dim i As Integer = 0
+            Dim flname, ncd_name As String
+            flname = OpenFileDialog1.FileName
+            ncd_name = System.IO.Path.ChangeExtension(flname, ".ncd")
+            Dim sw As New StreamWriter(ncd_name) : Dim i As Integer = 0
             sw.WriteLine(idxno(i) & "(  start-----)")
 
-            FileOpen(1, fl, OpenMode.Input)
+            FileOpen(1, flname, OpenMode.Input)
             Try
                 Dim t As String
                 ' Lines before any G code are taken as G00.
@@ -242,7 +242,7 @@ Public Class Form1
                 FileClose(1)
                 sw.Close()
             End Try
-            TextBox1.Text = My.Computer.FileSystem.ReadAllText(gn)
+            TextBox1.Text = My.Computer.FileSystem.ReadAllText(ncd_name)
         End If
 
     End Sub
@@ -283,11 +283,11 @@ Public Class Form1
         Dim dlgrslt As System.Windows.Forms.DialogResult
         dlgrslt = OpenFileDialog1.ShowDialog() 'ダイアログボックスを表示する 
 
-        Dim NCCの名前 As String = ""
+        Dim ncc_name As String = ""
         If dlgrslt = Windows.Forms.DialogResult.OK Then  'OKボタンがクリックされたとき 
             fg = OpenFileDialog1.FileName
-            NCCの名前 = System.IO.Path.ChangeExtension(fg, ".ncc")
-            Dim sw As New StreamWriter(NCCの名前)   'ファイル書込み用ストリーム
+            ncc_name = System.IO.Path.ChangeExtension(fg, ".ncc")
+            Dim sw As New StreamWriter(ncc_name)   'ファイル書込み用ストリーム
 
             layercnt = DXFout.Dxf_ReadLayer(fg, layers)
             lstlayer.Items.Clear()
@@ -494,9 +494,9 @@ Public Class Form1
             End If
             FileClose(1)
             sw.Close()
-            TextBox1.Text = My.Computer.FileSystem.ReadAllText(NCCの名前)
+            TextBox1.Text = My.Computer.FileSystem.ReadAllText(ncc_name)
         End If
-        DXF2NCC2 = NCCの名前
+        DXF2NCC2 = ncc_name
     End Function
 
     Private Sub Form1_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
