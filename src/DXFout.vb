@@ -18,7 +18,6 @@ Module DXFout
 		Dim Di, D0 As Double
 		Dim Y0, X0 As Double
 		Dim i As Short
-		Dim j As Short
 		Y0 = 0
 		X0 = 0
 		D0 = M * Z '基準径
@@ -26,11 +25,10 @@ Module DXFout
 
 		' All Dxf* writers print to channel 3, so it must be open before the first of them.
 		FileOpen(3, "wgear.dxf", OpenMode.Output)
+		DxfHeaderTables()
 		' The count written to the layer table must match the DxfLayer calls that follow, because
 		' Dxf_ReadLayer reads it back.
-		j = 2
-		DxfHeaderTables()
-		DxfLayerBegin(j)
+		DxfLayerBegin(2)
 		DxfLayer("0", 7)
 		DxfLayer("Gear", 3)
 		DxfEndTAB()
@@ -258,11 +256,9 @@ Module DXFout
 		Dim nLine, nArc, nCircle As Long
 		Dim a1, a2 As String
 		Dim sw As Boolean
-		Dim A4 As String
 		nLine = 0
 		nArc = 0
 		nCircle = 0
-		A4 = ""
 		FileOpen(1, flname, OpenMode.Input)
 		sw = DxfFind4("SECTION", "ENTITIES")
 		If sw = True Then
@@ -369,9 +365,7 @@ Module DXFout
 		Dim nLine As Long
 		Dim a1, a2 As String
 		Dim sw As Boolean
-		Dim A4 As String
 		nLine = 0
-		A4 = ""
 		FileOpen(1, flname, OpenMode.Input)
 		sw = DxfFind4("SECTION", "ENTITIES")
 		If sw = True Then
@@ -435,9 +429,7 @@ Module DXFout
 		Dim nArc As Long
 		Dim a1, a2 As String
 		Dim sw As Boolean
-		Dim A4 As String
 		nArc = 0
-		A4 = ""
 		FileOpen(1, flname, OpenMode.Input)
 		sw = DxfFind4("SECTION", "ENTITIES")
 		If sw = True Then
@@ -492,9 +484,7 @@ Module DXFout
 		Dim nCircle As Long
 		Dim a1, a2 As String
 		Dim sw As Boolean
-		Dim A4 As String
 		nCircle = 0
-		A4 = ""
 		FileOpen(1, flname, OpenMode.Input)
 		sw = DxfFind4("SECTION", "ENTITIES")
 		If sw = True Then
@@ -548,10 +538,8 @@ Module DXFout
 		Dim sw As Boolean
 		Dim f As Boolean
 		Dim pline As Short
-		Dim A4 As String
 		Dim y0, x0 As Double
 		nPolyLine = 0
-		A4 = ""
 		FileOpen(1, flname, OpenMode.Input)
 		sw = DxfFind4("SECTION", "ENTITIES")
 		If sw = True Then
@@ -652,10 +640,8 @@ Module DXFout
 		Dim a1, a2 As String
 		Dim sw As Boolean
 		Dim f, seqend, begin_v As Boolean
-		Dim A4 As String
 		Dim x0 As Long
 		nPolyLine = 0
-		A4 = ""
 		FileOpen(1, flname, OpenMode.Input)
 		sw = DxfFind4("SECTION", "ENTITIES")
 		If sw = True Then
@@ -739,7 +725,6 @@ Module DXFout
 		' step of nearly 0, and "I5.000000J0.000000".
 		Dim aa, i, j, a As Double
 		Dim L, lx, ly As Double
-		Dim ls As String
 		'ラジアンを角度に（ふせるため４を２で割ってぁります）
 		a = System.Math.Atan(ta) / Rad * 4 / 2 '開き角度
 		lx = sx2 - sx1 : ly = sy2 - sy1
@@ -771,8 +756,7 @@ Module DXFout
 		' it relative to the start point.
 		i = j * System.Math.Cos((aa + 90) * Rad) + lx / 2
 		j = j * System.Math.Sin((aa + 90) * Rad) + ly / 2
-		ls = "I" & Format(i, "####0.000000") & "J" & Format(j, "####0.000000")
-		GetGcodeIJ = ls
+		GetGcodeIJ = "I" & Format(i, "####0.000000") & "J" & Format(j, "####0.000000")
 	End Function
 	
 	'機能  :指定のレイヤーが存在するか調べる（主にレイヤーテーブルを走査する）

@@ -259,7 +259,7 @@ Public Class Form1
     'DXF -> NCC
     Function DXF2NCC2() As String
         Dim lnn As String
-        Dim keyword, val1 As String
+        Dim val1 As String
         Dim fl, fg As String   'layer名、入力DxfFileName
         Dim idx As Long
         Dim arcAngl, arcAngl2, arcRadius As Double
@@ -306,8 +306,7 @@ Public Class Form1
                     ' read so the pairing stays aligned.
                     If Trim(lnn) = "0" Then
                         val1 = Trim(val1)
-                        keyword = val1
-                        Select Case keyword
+                        Select Case val1
                             Case "LINE"    'LINE 
                                 ' Reading stops at group 31. Any later codes are passed over in
                                 ' pairs by the outer loop until the next 0.
