@@ -634,13 +634,13 @@ Module DXFout
 	'dat(O)   DXFデータ獲得
 	'
 	Function Dxf_ReadPolyLine2(ByVal flname As String, ByRef buf() As String, ByRef dat(,) As Double) As Long
-		' Uses the same row layout as Dxf_ReadPolyLine. x0 keeps the row index of the first vertex
-		' of the current polyline.
+		' Uses the same row layout as Dxf_ReadPolyLine. begin_row keeps the row index of the first
+		' vertex of the current polyline.
 		Dim nPolyLine As Long
 		Dim a1, a2 As String
 		Dim sw As Boolean
 		Dim f, seqend, begin_v As Boolean
-		Dim x0 As Long
+		Dim begin_row As Long
 		nPolyLine = 0
 		FileOpen(1, flname, OpenMode.Input)
 		sw = DxfFind4("SECTION", "ENTITIES")
@@ -694,7 +694,7 @@ Module DXFout
 									End Select
 								Loop 
 								If begin_v = True Then
-									x0 = nPolyLine
+									begin_row = nPolyLine
 									begin_v = False
 								End If
 								If seqend = True Then 'ポリライン終端？
